@@ -63,4 +63,51 @@ Public Class Form1
                 End Try
         End Select
     End Sub
+
+    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
+        If btnStart.Text = strNotRunning Then
+            ProcessMain(True)
+            btnStart.Text = strRunning
+            Select Case ComportCfg
+                Case Param.Demo
+                    tmrDemo.Start()
+                Case Param.com1 To Param.com5
+                    tmrComPort.Start()
+            End Select
+        Else
+            tmrDemo.Stop()
+            tmrComPort.Stop()
+            btnStart.Text = strNotRunning
+        End If
+    End Sub
+
+    Private Sub tmrDemo_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrDemo.Tick, tmrComPort.Tick
+        ProcessMain()
+    End Sub
+
+    Private Sub tmrAuto_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAuto.Tick
+        If btnStart.Text = strNotRunning Then btnStart.PerformClick()
+    End Sub
+
+    Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
+        Me.BeginInvoke(New MethodInvoker(AddressOf ProcessMain2))
+    End Sub
+
+    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        Select Case e.KeyCode
+            Case Keys.F1
+                bArrowPoint = Not bArrowPoint
+                ProcessMain(True)
+            Case Keys.F3
+                btnStart.PerformClick()
+        End Select
+    End Sub
+
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        tmrDemo.Stop()
+        tmrComPort.Stop()
+        tmrAuto.Stop()
+        SaveCfg()
+        SerialPort1.Close()
+    End Sub
 End Class

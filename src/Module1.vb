@@ -699,7 +699,7 @@ ExitDrawPelorus:
             ' Timers are stopped for the length of one measurement. ProcessMain3 starts them again
             ' after the reading is handled.
             With Form1
-                Select Case Rig
+                Select Case ComportCfg
                     Case Param.Demo
                         .tmrDemo.Stop()
                     Case Param.com1 To Param.com5
