@@ -100,6 +100,10 @@ Public Class Form1
                 ProcessMain(True)
             Case Keys.F3
                 btnStart.PerformClick()
+            Case Keys.F11
+                Using Popup As New Form2
+                    Popup.ShowDialog(Me)
+                End Using
         End Select
     End Sub
 
