@@ -58,4 +58,23 @@ Public Class SettingsTests
         DrawPelorus(7, 3, True, 1)
         Assert.Contains("%DF" & Format(First + 30, str3zeros) & "°", f.lblPacket.Text)
     End Sub
+
+    <Fact>
+    Public Sub LargeDialTakesTheDialUntilItCloses()
+        Dim f = Start()
+        Using Popup As New Form2
+            Popup.Show()
+            Popup.chkPelorusBig.Checked = True
+            Popup.btnOK.PerformClick()
+        End Using
+        Dim Big = WindowsApplication1.My.Forms.Form4
+        Assert.True(Big.Visible)
+        Assert.StartsWith(Progname & " (", Big.Text)
+        Dim Box = Big.PictureBox1.ClientRectangle
+        Assert.Equal(CSng(Math.Min(Box.Width \ 2, Box.Height \ 2) - 10), ModuleValue("PelRadius"))
+        Big.Close()
+        Assert.False(bPelorusBig)
+        Assert.True(F4Width > 0)
+        Assert.Equal(CSng(f.PictureBox1.ClientSize.Width \ 2 - 15), ModuleValue("PelRadius"))
+    End Sub
 End Class
