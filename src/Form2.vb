@@ -59,7 +59,6 @@ Public Class Form2
             Form4.Close()
         End If
         ProcessMain(True)
-        Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 End Class

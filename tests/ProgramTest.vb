@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Each test runs the program in a folder of its own, as a user starts it there.
 ''' </summary>
@@ -10,14 +8,10 @@ Public MustInherit Class ProgramTest
 
     Protected Sub New()
         Directory.CreateDirectory(Folder)
-        Environment.CurrentDirectory = Folder
         strAppPath = Folder
         DefaultParams()
         bFirstStart = False
-        bTerminalInRxTx = False
-        bSquelchOpen = False
         TxCount = 0
-        RxCount = 0
         Rnd(-1)
         Randomize(7)
     End Sub
@@ -77,7 +71,6 @@ Public MustInherit Class ProgramTest
         For Each Window In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
             Window.Close()
         Next
-        Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(Folder, True)
     End Sub
 End Class
