@@ -35,7 +35,7 @@ Public Class MainWindowTests
         Assert.True(PumpUntil(Function() CompleteCyclusCounts = 2))
         Assert.Equal("2>15", f.ToolStripStatusLabel4.Text)
         Assert.True(f.ProgressBar1.Value > 0 Or f.ProgressBar2.Value > 0)
-        Assert.Contains(CType(ModuleValue("arrTheBugDegrees"), Integer()), Function(Degrees) Degrees <> cNoDegrees)
+        Assert.Contains(Markers(), Function(Degrees) Degrees <> cNoDegrees)
         Press(Keys.F3)
         Assert.Equal(strNotRunning, f.btnStart.Text)
         Assert.False(f.tmrDemo.Enabled)
@@ -53,7 +53,7 @@ Public Class MainWindowTests
                       Return CompleteCyclusCounts = 2
                   End Function)
         Assert.DoesNotContain(Names, Function(Name) Name.Contains(strAntToken))
-        Assert.DoesNotContain(CType(ModuleValue("arrTheBugDegrees"), Integer()), Function(Degrees) Degrees <> cNoDegrees)
+        Assert.DoesNotContain(Markers(), Function(Degrees) Degrees <> cNoDegrees)
         Press(Keys.F1)
         Assert.True(bArrowPoint)
         Assert.Equal(0, CompleteCyclusCounts)

@@ -67,6 +67,13 @@ Public MustInherit Class ProgramTest
         Return GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField(name, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
     End Function
 
+    ''' <summary>
+    ''' The bearings kept for the markers on the dial; cNoDegrees marks an empty slot.
+    ''' </summary>
+    Protected Shared Function Markers() As Integer()
+        Return CType(ModuleValue("arrTheBugDegrees"), Integer())
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each Window In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
             Window.Close()

@@ -51,10 +51,10 @@ Public Class SettingsTests
         DrawPelorus(7, 3, True, 1)
         DrawPelorus(-2, 9, True, 1)
         Dim First = CalcDegrees(New PointF(7, 3))
-        Assert.Equal({First, CalcDegrees(New PointF(-2, 9))}, CType(ModuleValue("arrTheBugDegrees"), Integer()).Take(2))
+        Assert.Equal({First, CalcDegrees(New PointF(-2, 9))}, Markers().Take(2))
         PelCaliBrationValue360 = 30
         UpdateTheBug(PelCaliBrationValue360)
-        Assert.Equal({First + 30, cNoDegrees}, CType(ModuleValue("arrTheBugDegrees"), Integer()).Take(2))
+        Assert.Equal({First + 30, cNoDegrees}, Markers().Take(2))
         DrawPelorus(7, 3, True, 1)
         Assert.Contains("%DF" & Format(First + 30, str3zeros) & "°", f.lblPacket.Text)
     End Sub
