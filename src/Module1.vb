@@ -1513,7 +1513,7 @@ ExitDrawPelorus:
         If quality > 0 And quality <= 9 Then
             strQuality = "/" & quality.ToString
         End If
-        result = ";" & Time & "*" & Format(Now, "ddHHMM") & "/" & strFixlatitude & "\" & strFixLongitude & "\" _
+        result = ";" & Time & "*" & Format(Now, "ddHHmm") & "/" & strFixlatitude & "\" & strFixLongitude & "\" _
         & Format(degrees, str3zeros) & "/" & strArrowlength & " %DF" & Format(degrees, str3zeros) & strDegreesChar & strQuality & strComment
         result = strCallSign & ">APDF02 <UI R Len=" & result.Length.ToString & ">:" & vbNewLine & result
         WritePacketFile(result)

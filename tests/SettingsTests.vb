@@ -40,7 +40,7 @@ Public Class SettingsTests
         Dim Lines = File.ReadAllText(Path.Combine(Folder, "Packet.txt")).Split({vbNewLine}, StringSplitOptions.None)
         Assert.Equal(f.lblPacket.Text, String.Join(vbNewLine, Lines))
         Assert.Equal("DL1ABC>APDF02 <UI R Len=" & Lines(1).Length & ">:", Lines(0))
-        Assert.Matches("^;\d\d:\d\d:\d\d \*\d{6}/0000\.00N\\00000\.00E\\(\d{3})/200 %DF\1°(/[1-9])?Test$", Lines(1))
+        Assert.Matches("^;(\d\d):(\d\d):\d\d \*\d\d\1\2/0000\.00N\\00000\.00E\\(\d{3})/200 %DF\3°(/[1-9])?Test$", Lines(1)) ' day, hour, minute
     End Sub
 
     <Fact>
