@@ -1414,15 +1414,13 @@ ExitDrawPelorus:
         Dim bEnd As Boolean
         Dim dblTime, dblPause, FirstTime As Double
         bEnd = False
-        dblPause = DateAndTime.Timer + (x / 1000)
+        FirstTime = DateAndTime.Timer
+        dblPause = FirstTime + (x / 1000)
         Do
             dblTime = DateAndTime.Timer
-            FirstTime = dblTime
-            If (FirstTime > 86389) Then
-                dblPause = dblPause - 86389
-            Else
-                If (FirstTime >= dblPause) Then bEnd = True
-            End If
+            ' At midnight the timer starts again from 0.
+            If (dblTime < FirstTime) Then dblTime += 86400
+            If (dblTime >= dblPause) Then bEnd = True
         Loop Until bEnd
     End Sub
 
