@@ -798,7 +798,7 @@ ExitDrawPelorus:
             ' Received bytes are shown unless the terminal is set to show requests, which GetRSSI
             ' does instead.
             If Not (bTerminal And bTerminalInRxTx) Then ShowTerminal(arrRXbuff, False, " {Data recieved Tx and Rx " & Format(TxCount, str3zeros) & ">" & Format(RxCount, str3zeros) & "x}")
-            If RxCount > 1000 Then RxCount = 0
+            If RxCount >= 999 Then RxCount = 0
 
 
             ' While not running, a reply is only shown in the terminal and is never evaluated.
