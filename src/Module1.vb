@@ -758,7 +758,8 @@ ExitDrawPelorus:
             Try
                 .SerialPort1.Read(arrRXbuff, 0, Values + 1)
             Catch
-
+                ' ProcessMain stopped the timer for this request: the next tick asks again.
+                If .btnStart.Text = strRunning Then .tmrComPort.Start()
                 Exit Sub
             End Try
 
