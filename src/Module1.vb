@@ -344,6 +344,7 @@ Module Module1
         ' the bearing and its opposite, plus the perpendicular line. Setting cNoDegrees suppresses
         ' the number and the bug.
         If bArrowPoint = False Then ' With Arrow
+            pen1.Dispose()
             pen1 = New Pen(Color.Yellow, 2)
             PelOpposit = ScaleVectorLength(PelCenter, ArrowLength, Degrees + 180) ' Opposit
             GraphX.DrawLine(pen1, PelSmalDots, PelOpposit) ' The Arrow
@@ -356,6 +357,7 @@ Module Module1
         Else ' with Arrowpoint 
             If bArrowPoint = bDrawArrow Then
                 If Degrees <> cNoDegrees And PelSmalDots <> PelCenter Then
+                    pen1.Dispose()
                     pen1 = New Pen(Color.White, 2)
                     GraphX.DrawLine(pen1, PelCenter, PelSmalDots) ' The Arrow
                     DrawPelorusArrowPoint(PelCenter, PelSmalDots)
@@ -396,7 +398,7 @@ ExitDrawPelorus:
             ArcY = PelCenter.Y + y1
             Dim ScaleDot As Single
 
-
+            pen1.Dispose()
             Select Case DegreesCalc
                 Case 0
                     ScaleDot = 1.11
