@@ -668,7 +668,7 @@ ExitDrawPelorus:
         Dim Value As Integer
         Static bSquelchOpen As Boolean
         If bReset Then
-            Count = 100
+            Count = Param.Xaxis
             CompleteCyclusCounts = 0
             averagedX = 0
             averagedY = 0
@@ -718,8 +718,8 @@ ExitDrawPelorus:
             '  TURN PROMPT
             '  Do Before Selecting
             Select Case Count
-                Case Is > 103, 0
-                    Count = 100
+                Case Is > Param.YplusSense, 0
+                    Count = Param.Xaxis
             End Select
             ' Count runs through the positions 100..103, which are the Param.Xaxis..YplusSense
             ' values. With a sense antenna it steps by 1 (100,101,102,103). Without one it steps
@@ -892,22 +892,22 @@ ExitDrawPelorus:
             If XYAmplitudes(0) > SquelchLevel Or XYAmplitudes(2) > SquelchLevel Then bSquelchOpen = True
             If XYAmplitudes(0) = 0 And XYAmplitudes(2) = 0 Then bSquelchOpen = False
             Select Case Count
-                Case Param.Xaxis + 2
+                Case Param.Yaxis
                     If (XYAmplitudes(0) >= SquelchLevel Or XYAmplitudes(2) >= SquelchLevel) And bArrowPoint = False Then bSquelchOpen = True
 
-                Case Param.XplusSense + 2
+                Case Param.YplusSense
                     If (XYAmplitudes(0) >= SquelchLevel Or XYAmplitudes(2) >= SquelchLevel) And bArrowPoint = True Then bSquelchOpen = True
             End Select
             ' A full cycle is counted on the last position of the sequence: 103 with a sense
             ' antenna and 102 without. CompleteCyclusCounts is what gates drawing the arrow and
             ' the bug.
             Select Case Count
-                Case Param.XplusSense + 2
+                Case Param.YplusSense
                     If bArrowPoint = True Then
                         CompleteCyclusCounts += 1
                         ShowToolStripStatusLabel4(CompleteCyclusCounts, MaxAverageCycles)
                     End If
-                Case Param.Xaxis + 2
+                Case Param.Yaxis
                     If bArrowPoint = False Then
                         CompleteCyclusCounts += 1
                         ShowToolStripStatusLabel4(CompleteCyclusCounts, MaxAverageCycles)
@@ -918,12 +918,12 @@ ExitDrawPelorus:
             ' bChangeSenseAntDirection reverses this inside GetSetSign.
             If bArrowPoint Then ' measuring the signs
                 Select Case Count
-                    Case Param.Xaxis + 1
+                    Case Param.XplusSense
                         averagedX = GetSetSign(XYAmplitudes(0), XYAmplitudes(1)) * averagedX
-                    Case Param.Yaxis + 1
+                    Case Param.YplusSense
                         averagedY = GetSetSign(XYAmplitudes(2), XYAmplitudes(3)) * averagedY
                 End Select
-                If CompleteCyclusCounts = 0 And Count = 100 Then
+                If CompleteCyclusCounts = 0 And Count = Param.Xaxis Then
                     averagedX = 0
                     averagedY = 0
                 End If
@@ -943,7 +943,7 @@ ExitDrawPelorus:
             ' After MaxAverageCycles full cycles, the position, the cycle count and all four
             ' running values restart from zero.
             If CompleteCyclusCounts >= MaxAverageCycles Then
-                Count = 100
+                Count = Param.Xaxis
                 CompleteCyclusCounts = 0
                 Average(0, 0, True) ' reset XYAmplitudes values
             Else
@@ -1223,8 +1223,7 @@ ExitDrawPelorus:
         strArrowlength = "200"
         strComment = "HF-Peiler"
 
-        ' The same value as Param.ft840.
-        Rig = 840
+        Rig = Param.ft840
         ComportCfg = Param.Demo
         BaudRateCfg = Param.baud1
         TimingDelaymSec = 0  ' mS
@@ -1233,7 +1232,7 @@ ExitDrawPelorus:
         PelCaliBrationValue360 = 0
         SquelchLevel = 0
         SoundCardHandle = 0
-        Samplerate = 8000
+        Samplerate = Sound.b1
 
         bFirstStart = True
         bAutoStart = False
