@@ -294,7 +294,7 @@ Module Module1
 
         Dim ArrowP1 As New System.Drawing.PointF(0, 0)
         Dim PelCenter As New System.Drawing.PointF(PelCenterX, PelcenterY)
-        Dim PelSmalDots As New System.Drawing.PointF
+        Dim PelArrowPoint As New System.Drawing.PointF
 
 
         Dim PelSourcePoint As New PointF(x, y)
@@ -338,7 +338,7 @@ Module Module1
         ArrowLength = GetArrowLength(PelSourcePoint)
         Degrees = CalcDegrees(PelSourcePoint)
         Degrees = LimitDegrees(Degrees + PelCaliBrationValue360)
-        PelSmalDots = ScaleVectorLength(PelCenter, ArrowLength, Degrees) ' The Arrow
+        PelArrowPoint = ScaleVectorLength(PelCenter, ArrowLength, Degrees) ' The Arrow
 
         ' Without a sense antenna the bearing is ambiguous, so a cross is drawn: the line through
         ' the bearing and its opposite, plus the perpendicular line. Setting cNoDegrees suppresses
@@ -347,7 +347,7 @@ Module Module1
             pen1.Dispose()
             pen1 = New Pen(Color.Yellow, 2)
             PelOpposit = ScaleVectorLength(PelCenter, ArrowLength, Degrees + 180) ' Opposit
-            GraphX.DrawLine(pen1, PelSmalDots, PelOpposit) ' The Arrow
+            GraphX.DrawLine(pen1, PelArrowPoint, PelOpposit) ' The Arrow
 
             PelOpposit = ScaleVectorLength(PelCenter, ArrowLength, Degrees + 90) ' Opposit
             PelArrowPoint2 = ScaleVectorLength(PelCenter, ArrowLength, Degrees + 270) ' Opposit
@@ -356,11 +356,11 @@ Module Module1
             Degrees = cNoDegrees
         Else ' with Arrowpoint 
             If bArrowPoint = bDrawArrow Then
-                If Degrees <> cNoDegrees And PelSmalDots <> PelCenter Then
+                If Degrees <> cNoDegrees And PelArrowPoint <> PelCenter Then
                     pen1.Dispose()
                     pen1 = New Pen(Color.White, 2)
-                    GraphX.DrawLine(pen1, PelCenter, PelSmalDots) ' The Arrow
-                    DrawPelorusArrowPoint(PelCenter, PelSmalDots)
+                    GraphX.DrawLine(pen1, PelCenter, PelArrowPoint) ' The Arrow
+                    DrawPelorusArrowPoint(PelCenter, PelArrowPoint)
                 End If
             End If
         End If
@@ -389,10 +389,10 @@ ExitDrawPelorus:
         ' step, only 0, 90, 180 and 270 hit the special cases.
         For DegreesCalc = 0 To 359.9999! Step DegreesStep
 
-            Dim freq As Double = (DegreesCalc - 90) * rad
+            Dim angle As Double = (DegreesCalc - 90) * rad
 
-            Dim x1 As Single = CSng(Math.Cos(freq)) * PelRadius
-            Dim y1 As Single = CSng(Math.Sin(freq)) * PelRadius
+            Dim x1 As Single = CSng(Math.Cos(angle)) * PelRadius
+            Dim y1 As Single = CSng(Math.Sin(angle)) * PelRadius
 
             ArcX = PelCenter.X + x1
             ArcY = PelCenter.Y + y1
@@ -500,7 +500,7 @@ ExitDrawPelorus:
 
         Dim pDot As New PointF
 
-        Dim freq As Double
+        Dim angle As Double
 
 
         Dim pIndex As Integer
@@ -531,9 +531,9 @@ ExitDrawPelorus:
 
                 For i = 0 To UB
                     If arrTheBugDegrees(i) <> cNoDegrees Then
-                        freq = (arrTheBugDegrees(i) - 90) * rad
-                        pDot.X = pcenter.X + CSng(Math.Cos(freq) * r)
-                        pDot.Y = pcenter.Y + CSng(Math.Sin(freq) * r)
+                        angle = (arrTheBugDegrees(i) - 90) * rad
+                        pDot.X = pcenter.X + CSng(Math.Cos(angle) * r)
+                        pDot.Y = pcenter.Y + CSng(Math.Sin(angle) * r)
 
                         GraphX.FillEllipse(Brushes.DarkGray, pDot.X - 5, pDot.Y - 5, 10, 10)
                     End If
@@ -546,9 +546,9 @@ ExitDrawPelorus:
         If pIndex < UB Then
             i = pIndex + 1
             If arrTheBugDegrees(i) <> cNoDegrees Then
-                freq = (arrTheBugDegrees(i) - 90) * rad
-                pDot.X = pcenter.X + CSng(Math.Cos(freq) * r)
-                pDot.Y = pcenter.Y + CSng(Math.Sin(freq) * r)
+                angle = (arrTheBugDegrees(i) - 90) * rad
+                pDot.X = pcenter.X + CSng(Math.Cos(angle) * r)
+                pDot.Y = pcenter.Y + CSng(Math.Sin(angle) * r)
 
                 GraphX.FillEllipse(Brushes.DarkGray, pDot.X - 5, pDot.Y - 5, 10, 10)
             End If
@@ -557,9 +557,9 @@ ExitDrawPelorus:
         For i = 0 To UB
             If arrTheBugDegrees(i) <> cNoDegrees Then
 
-                freq = (arrTheBugDegrees(i) - 90) * rad
-                pDot.X = pcenter.X + CSng(Math.Cos(freq) * r)
-                pDot.Y = pcenter.Y + CSng(Math.Sin(freq) * r)
+                angle = (arrTheBugDegrees(i) - 90) * rad
+                pDot.X = pcenter.X + CSng(Math.Cos(angle) * r)
+                pDot.Y = pcenter.Y + CSng(Math.Sin(angle) * r)
 
                 Select Case i
                     Case pIndex + 1
@@ -574,9 +574,9 @@ ExitDrawPelorus:
         Next
         ' Bug rot zeichnen
         If arrTheBugDegrees(pIndex) <> cNoDegrees Then
-            freq = (arrTheBugDegrees(pIndex) - 90) * rad
-            pDot.X = pcenter.X + CSng(Math.Cos(freq) * r)
-            pDot.Y = pcenter.Y + CSng(Math.Sin(freq) * r)
+            angle = (arrTheBugDegrees(pIndex) - 90) * rad
+            pDot.X = pcenter.X + CSng(Math.Cos(angle) * r)
+            pDot.Y = pcenter.Y + CSng(Math.Sin(angle) * r)
 
 
             GraphX.FillEllipse(Brushes.Red, pDot.X - 3, pDot.Y - 3, 6, 6)
@@ -598,14 +598,14 @@ ExitDrawPelorus:
     Public Function ScaleVectorLength(ByVal pcenter As PointF, ByVal arrowlenght As Single, ByVal degrees As Integer) As PointF
         Dim currLenght As Single = (PelRadius * arrowlenght) / MaxInputXYValues
         Dim newPoint As PointF
-        Dim freq, i, j As Double
+        Dim angle, i, j As Double
         Dim x, y As Single
 
         If currLenght > PelRadius Then currLenght = PelRadius
 
-        freq = (degrees - 90) * rad
-        i = Math.Cos(freq)
-        j = Math.Sin(freq)
+        angle = (degrees - 90) * rad
+        i = Math.Cos(angle)
+        j = Math.Sin(angle)
 
         x = CSng(i * currLenght)
         y = CSng(j * currLenght)
@@ -1013,7 +1013,7 @@ ExitDrawPelorus:
     ''' True marks sent bytes (TX) and False received ones (RX). arrBytes must hold at least one
     ''' element. For example, {1,2,3} shows as "1,2,3".
     ''' </summary>
-    Public Sub ShowTerminal(ByVal arrBytes As Byte(), ByVal bRx As Boolean, ByVal Comment As String)
+    Public Sub ShowTerminal(ByVal arrBytes As Byte(), ByVal bTx As Boolean, ByVal Comment As String)
         Dim str As String = ""
         With Form1
             If UBound(arrBytes) > 0 Then
@@ -1022,7 +1022,7 @@ ExitDrawPelorus:
                 Next
             End If
             str &= arrBytes(UBound(arrBytes)).ToString
-            Select Case bRx
+            Select Case bTx
                 Case False '  Rx
                     .lblTerminal.BackColor = Color.LightGreen
                     .lblTerminal.Text = "RX< " & str & " " & Comment
@@ -1367,18 +1367,18 @@ ExitDrawPelorus:
     End Sub
     ' Degrees with compass  
     Public Function CalcDegrees(ByVal p As Drawing.PointF) As Integer
-        Dim radians As Integer
+        Dim alfa As Integer
 
         If p.X = 0 And p.Y = 0 Then
             CalcDegrees = cNoDegrees
             Exit Function
         End If
 
-        radians = CInt(Math.Atan2(p.X, p.Y) * rad1)
+        alfa = CInt(Math.Atan2(p.X, p.Y) * rad1)
         Dim beta As Integer = CInt(Math.Atan2(p.Y, p.X) * rad1)
         Select Case True
             Case p.X >= 0 And p.Y >= 0
-                CalcDegrees = radians
+                CalcDegrees = alfa
             Case p.X >= 0 And p.Y < 0
                 CalcDegrees = 90 - beta
             Case p.X < 0 And p.Y < 0
@@ -1433,7 +1433,7 @@ ExitDrawPelorus:
         Dim bTerminalVisible As Boolean
         Dim Hf1Heigth As Integer
         Dim strText As String = strConst
-        Dim LblPacket As Integer
+        Dim FrameHeight As Integer
         If strCallSign = "" Then strCallSign = strNoCall
 
         With Form1
@@ -1477,8 +1477,8 @@ ExitDrawPelorus:
             End If
 
 
-            LblPacket = .Height - .ClientSize.Height
-            .Height = Hf1Heigth + LblPacket
+            FrameHeight = .Height - .ClientSize.Height
+            .Height = Hf1Heigth + FrameHeight
 
             .lblTerminal.Visible = bTerminalVisible
             .lblPacket.Visible = bPacketLog
