@@ -343,7 +343,7 @@ Module Module1
         ' Without a sense antenna the bearing is ambiguous, so a cross is drawn: the line through
         ' the bearing and its opposite, plus the perpendicular line. Setting cNoDegrees suppresses
         ' the number and the bug.
-        If bArrowPoint = False Then ' With Arrow
+        If bArrowPoint = False Then ' Cross
             pen1.Dispose()
             pen1 = New Pen(Color.Yellow, 2)
             PelOpposit = ScaleVectorLength(PelCenter, ArrowLength, Degrees + 180) ' Opposit
