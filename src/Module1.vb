@@ -206,9 +206,6 @@ Module Module1
     ''' ProgressBar1.Maximum here, so the bar must be set up first.
     ''' </summary>
     Public Sub PelorusParams()
-        Dim PelOffset2 As Single = 0
-        Dim PelRadiusSmall2 As Single = 0
-
         Dim GraphX As Graphics
 
         Dim PelSmallDotRadius As Single
@@ -219,7 +216,6 @@ Module Module1
                 .BorderStyle = BorderStyle.Fixed3D
                 Dim x As Rectangle = .ClientRectangle
                 PelCenterX = x.Width \ 2
-                x = .ClientRectangle
                 PelcenterY = x.Height \ 2
                 PelSmallDotRadius = 6
 
@@ -256,7 +252,6 @@ Module Module1
                 PelRadiusBig = PelRadius * 2
 
                 PelRadiusSmall = PelSmallDotRadius * 2
-                PelSmallDotOffset = 2
                 pelRadiusDot = PelSmallDotOffset * 2
                 GraphX = .CreateGraphics
                 GraphX.Clear(Color.DarkGray)
@@ -292,7 +287,6 @@ Module Module1
         Const bDrawArrow As Boolean = True
         Dim ArrowLength As Single
 
-        Dim ArrowP1 As New System.Drawing.PointF(0, 0)
         Dim PelCenter As New System.Drawing.PointF(PelCenterX, PelcenterY)
         Dim PelArrowPoint As New System.Drawing.PointF
 
@@ -324,10 +318,9 @@ Module Module1
         textFont.Dispose()
 
 
-        Dim rectF1 As New RectangleF
+        Dim rectF1 As New RectangleF(PelOffset1x, PelOffset1y, PelRadiusBig, PelRadiusBig)
         Dim pen1 As New Pen(Color.Blue, 4)
 
-        rectF1 = New RectangleF(PelOffset1x, PelOffset1y, PelRadiusBig, PelRadiusBig)
         GraphX.FillEllipse(Brushes.Black, rectF1)
         GraphX.DrawEllipse(pen1, rectF1)
 
@@ -665,21 +658,19 @@ ExitDrawPelorus:
     ''' precede any DrawTheBug.
     ''' </summary>
     Public Sub ProcessMain(Optional ByVal bReset As Boolean = False)
-        Dim Value As Integer
         Static bSquelchOpen As Boolean
         If bReset Then
             Count = Param.Xaxis
             CompleteCyclusCounts = 0
             averagedX = 0
             averagedY = 0
-            Value = 0
             bSquelchOpen = False
 
             TurnPrompt()
             Average(0, 0, True) ' reset values for new Rig
             With Form1
-                .ProgressBar1.Value = Value
-                .ProgressBar2.Value = Value
+                .ProgressBar1.Value = 0
+                .ProgressBar2.Value = 0
             End With
 
             ShowToolStripStatusLabel4(CompleteCyclusCounts, MaxAverageCycles)
@@ -744,8 +735,7 @@ ExitDrawPelorus:
 
             Select Case ComportCfg
                 Case Param.Demo
-                    Value = GetRndInputValue()
-                    ProcessMain3(Value)
+                    ProcessMain3(GetRndInputValue())
                 Case Param.com1 To Param.com5
                     GetRSSI()
             End Select
